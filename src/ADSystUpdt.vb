@@ -243,7 +243,7 @@ Public Class ADSystUpdt
     Private Function IsInComponentFolder(ByVal sFilePath As String) As Boolean
         Try
             Dim sBase As String = Path.GetFullPath(sComponentPath & "\")
-            If Not sBase.EndsWith("\") Then sBase = sBase & "\"
+            If Not sBase.EndsWith(Path.DirectorySeparatorChar) Then sBase = sBase & Path.DirectorySeparatorChar
             Dim sFull As String = Path.GetFullPath(sFilePath)
             Return sFull.Length > sBase.Length AndAlso sFull.StartsWith(sBase, StringComparison.OrdinalIgnoreCase)
         Catch ex As Exception
