@@ -94,6 +94,8 @@ Public Class ADSystUpdtTests
         Open("http://127.0.0.1:8088/missing/").cmdRefresh.PerformClick()
         Assert.Equal(0, frm.DataGridView1.Rows.Count)
         Assert.Contains("standard_downloads_cust_", File.ReadAllText(SErrFName))
+        GLOBALDB_REBUILD.WebDBFunctions.sWebUrl = "http://127.0.0.1:1/"
+        Assert.False(WebModule.IsConnectionAvailable())
     End Sub
 
     <Fact>
