@@ -27,7 +27,7 @@ Public Class ADSystUpdtTests
         Return frm
     End Function
 
-    'Refreshes, then downloads (row -1: all) into sTemp as the component folder.
+    'Refreshes, copies the named files of this build into sTemp as the component folder, then downloads row (-1: all).
     Private Sub Download(ByVal row As Double, ParamArray ByVal sLocal() As String)
         Open().cmdRefresh.PerformClick()
         sComponentPath = sTemp
