@@ -190,9 +190,9 @@ Public Class ADSystUpdt
                     sFilePath = sComponentPath & "\" & sfilename
                     If File.Exists(sFilePath) Then
                         fv = FileVersionInfo.GetVersionInfo(sFilePath)
-                        sfileVers = fv.FileVersion.ToString()
+                        sfileVers = fv.FileVersion
                     End If
-                    If (Len(Trim(svers_required)) > 0) And (Len(Trim(sfileVers)) <= 0 Or (Trim(sfileVers) < Trim(svers_required))) Then
+                    If (Len(Trim(svers_required)) > 0) And (Len(Trim(sfileVers)) <= 0 Or IsOlderVersion(sfileVers, svers_required)) Then
                         sErrMessage = ""
                         sErrMessage = WebModule.DownloadFile(sFilePath, MSystem_FTP_HostName & "/" & SWebProjPath & "/components/" & sfilename, MSystem_FTP_UserName, MSystem_FTP_Password)
                         If Len(Trim(sErrMessage)) > 0 Then
@@ -226,9 +226,9 @@ Public Class ADSystUpdt
                         sFilePath = sComponentPath & "\" & sfilename
                         If File.Exists(sFilePath) Then
                             fv = FileVersionInfo.GetVersionInfo(sFilePath)
-                            sfileVers = fv.FileVersion.ToString()
+                            sfileVers = fv.FileVersion
                         End If
-                        If (Len(Trim(svers_required)) > 0) And (Len(Trim(sfileVers)) <= 0 Or (Trim(sfileVers) < Trim(svers_required))) Then
+                        If (Len(Trim(svers_required)) > 0) And (Len(Trim(sfileVers)) <= 0 Or IsOlderVersion(sfileVers, svers_required)) Then
                             sErrMessage = ""
                             sErrMessage = WebModule.DownloadFile(sFilePath, MSystem_FTP_HostName & "/" & SWebProjPath & "/components/" & sfilename, MSystem_FTP_UserName, MSystem_FTP_Password)
                             If Len(Trim(sErrMessage)) > 0 Then
@@ -240,6 +240,17 @@ Public Class ADSystUpdt
             End If
         End If
     End Sub
+    'True when version sVers is below sVersRequired, comparing part by part as numbers.
+    Private Function IsOlderVersion(ByVal sVers As String, ByVal sVersRequired As String) As Boolean
+        Dim aVers() As String = Split(Trim(sVers), ".")
+        Dim aRequired() As String = Split(Trim(sVersRequired), ".")
+        For i As Integer = 0 To Math.Max(aVers.Length, aRequired.Length) - 1
+            Dim dVers As Double = If(i < aVers.Length, Val(aVers(i)), 0)
+            Dim dRequired As Double = If(i < aRequired.Length, Val(aRequired(i)), 0)
+            If dVers <> dRequired Then Return dVers < dRequired
+        Next
+        Return False
+    End Function
     Private Function IsInComponentFolder(ByVal sFilePath As String) As Boolean
         Try
             Dim sBase As String = Path.GetFullPath(sComponentPath & "\")

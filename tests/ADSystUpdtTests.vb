@@ -27,16 +27,25 @@ Public Class ADSystUpdtTests
         Return frm
     End Function
 
-    'Refreshes, copies the named files of this build into sTemp as the component folder, then downloads row (-1: all).
-    Private Sub Download(ByVal row As Double, ParamArray ByVal sLocal() As String)
+    'Refreshes and copies the named files of this build into sTemp as the component folder; returns the listed rows.
+    Private Function Listed(ParamArray ByVal sLocal() As String) As DataTable
         Open().cmdRefresh.PerformClick()
         sComponentPath = sTemp
         For Each sName As String In sLocal
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, sName), Path.Combine(sTemp, sName))
             File.SetLastWriteTime(Path.Combine(sTemp, sName), New DateTime(2020, 1, 1))
         Next
+        Return CType(frm.DataGridView1.DataSource, DataView).Table
+    End Function
+
+    'Downloads row (-1: all) as the Download button and a double-click do.
+    Private Sub Download(ByVal row As Double)
         GetType(ADSystUpdt).GetMethod("Downloadfiles", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, New Object() {row})
     End Sub
+
+    Private Function Touched(ByVal sName As String) As Boolean
+        Return File.GetLastWriteTime(Path.Combine(sTemp, sName)) <> New DateTime(2020, 1, 1)
+    End Function
 
     Private Function Vers(ByVal sName As String) As String
         If Not File.Exists(Path.Combine(sTemp, sName)) Then Return "missing"
@@ -99,18 +108,29 @@ Public Class ADSystUpdtTests
     End Sub
 
     <Fact>
-    Public Sub DownloadAllFetchesMissingAndOlderFilesOnly()
-        Download(-1, "GLOBALDB_REBUILD.dll", "MySql.Data.dll")
+    Public Sub DownloadAllFetchesMissingOlderAndUnversionedFilesOnly()
+        'The added row asks 8.0.4.0, below the installed 8.0.31.0 though above it as text; MODADSYSTUPDT.dll has no version.
+        Listed("GLOBALDB_REBUILD.dll", "MySql.Data.dll").Rows.Add("MySql.Data.dll", "8.0.4.0", "components", 1)
+        File.WriteAllText(Path.Combine(sTemp, "MODADSYSTUPDT.dll"), "no version resource")
+        Download(-1)
         Assert.Equal("1.1.0.0", Vers("GLOBALDB_REBUILD.dll"))
         Assert.Equal("1.1.0.0", Vers("MODADSYSTUPDT.dll"))
-        Assert.Equal(New DateTime(2020, 1, 1), File.GetLastWriteTime(Path.Combine(sTemp, "MySql.Data.dll")))
+        Assert.False(Touched("MySql.Data.dll"))
     End Sub
 
     <Fact>
     Public Sub DownloadOneFetchesThatRowAlone()
+        'MySql.Data.dll asks 8.0.100.0, above the installed 8.0.31.0 though below it as text.
+        Listed("MySql.Data.dll").Rows(1)("fvers") = "8.0.100.0"
+        File.WriteAllText(Path.Combine(sTemp, "GLOBALDB_REBUILD.dll"), "no version resource")
         Download(2)
         Assert.Equal("1.1.0.0", Vers("MODADSYSTUPDT.dll"))
-        Assert.Equal("missing", Vers("GLOBALDB_REBUILD.dll"))
+        Assert.Null(Vers("GLOBALDB_REBUILD.dll"))
+        Assert.False(Touched("MySql.Data.dll"))
+        Download(1)
+        Assert.True(Touched("MySql.Data.dll"))
+        Download(0)
+        Assert.Equal("1.1.0.0", Vers("GLOBALDB_REBUILD.dll"))
     End Sub
 
     <Fact>
