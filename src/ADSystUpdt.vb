@@ -50,7 +50,7 @@ Public Class ADSystUpdt
         End If
         Return False
     End Function
-    Private Sub GLMismatch_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ADSystUpdt_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim fv As Object
         Dim sfileVers As String = ""
         Dim sFname As String = Me.GetType.Assembly.GetName.Name
@@ -113,7 +113,7 @@ Public Class ADSystUpdt
             .MultiSelect = True
         End With
     End Sub
-    Private Sub cmdCan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExt.Click
+    Private Sub cmdExt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExt.Click
         Me.Close()
     End Sub
     Private Sub CompanyProfileToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
