@@ -153,7 +153,7 @@ Public Class ADSystUpdt
             End If
         End If
     End Sub
-    Private Sub Downloadfiles(ByVal M_rowindex As Double)
+    Private Sub Downloadfiles(ByVal M_rowindex As Integer)
         Dim fv As Object
         Dim sfileVers As String = ""
         Dim sfilename As String = ""

@@ -39,7 +39,7 @@ Public Class ADSystUpdtTests
     End Function
 
     'Downloads row (-1: all) as the Download button and a double-click do.
-    Private Sub Download(ByVal row As Double)
+    Private Sub Download(ByVal row As Integer)
         GetType(ADSystUpdt).GetMethod("Downloadfiles", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, New Object() {row})
     End Sub
 
