@@ -18,7 +18,7 @@ Public Class ADSystUpdt
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
         Dim key = CType(msg.WParam.ToInt32(), System.Windows.Forms.Keys)
         If key = Keys.Enter Then
-            Select Case ActiveControl.GetType().Name.Trim().ToString().ToUpper()
+            Select Case ActiveControl.GetType().Name.ToUpper()
                 Case "NumericUpDown".ToUpper()
                     SendKeys.Send("{tab}")
                     Return True
@@ -51,13 +51,11 @@ Public Class ADSystUpdt
         Return False
     End Function
     Private Sub ADSystUpdt_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim fv As Object
         Dim sfileVers As String = ""
         Dim sFname As String = Me.GetType.Assembly.GetName.Name
         sFname = sFname + ".dll"
         If File.Exists(sComponentPath & "\" & sFname) = True Then
-            fv = FileVersionInfo.GetVersionInfo(sComponentPath & "\" & sFname)
-            sfileVers = fv.FileVersion.ToString()
+            sfileVers = FileVersionInfo.GetVersionInfo(sComponentPath & "\" & sFname).FileVersion
         End If
         Me.Text = sMenudesc & " @ " & sCompName & " (" & sUserId & ") Ver. " & sfileVers
         SErrFName = sStartupPath & "\errors\ErrLog_" & Format(Now, "yyyyMMdd") & ".txt"
@@ -84,7 +82,7 @@ Public Class ADSystUpdt
                 squery = "standard_downloads.php?compid=" & sCompId & "&esolutionsid=" & seSolutionsid & "&lastupdate=" & slastupdate
                 dtweb = GLOBALDB_REBUILD.WebDBFunctions.GetDataWeb(squery)
             Catch ex As Exception
-                IO.File.AppendAllText(SErrFName, "standard_downloads_cust_" & ex.Message.ToString & vbCrLf)
+                IO.File.AppendAllText(SErrFName, "standard_downloads_cust_" & ex.Message & vbCrLf)
             End Try
         Else
             MsgBox("Internet not connecting........")
@@ -154,7 +152,6 @@ Public Class ADSystUpdt
         End If
     End Sub
     Private Sub Downloadfiles(ByVal M_rowindex As Integer)
-        Dim fv As Object
         Dim sfileVers As String = ""
         Dim sfilename As String = ""
         Dim sPbupdate As String = ""
@@ -189,8 +186,7 @@ Public Class ADSystUpdt
                 If Len(Trim(sfilename)) > 0 AndAlso IsInComponentFolder(sComponentPath & "\" & sfilename) Then
                     sFilePath = sComponentPath & "\" & sfilename
                     If File.Exists(sFilePath) Then
-                        fv = FileVersionInfo.GetVersionInfo(sFilePath)
-                        sfileVers = fv.FileVersion
+                        sfileVers = FileVersionInfo.GetVersionInfo(sFilePath).FileVersion
                     End If
                     If (Len(Trim(svers_required)) > 0) And (Len(Trim(sfileVers)) <= 0 Or IsOlderVersion(sfileVers, svers_required)) Then
                         sErrMessage = ""
@@ -225,8 +221,7 @@ Public Class ADSystUpdt
                     If Len(Trim(sfilename)) > 0 AndAlso IsInComponentFolder(sComponentPath & "\" & sfilename) Then
                         sFilePath = sComponentPath & "\" & sfilename
                         If File.Exists(sFilePath) Then
-                            fv = FileVersionInfo.GetVersionInfo(sFilePath)
-                            sfileVers = fv.FileVersion
+                            sfileVers = FileVersionInfo.GetVersionInfo(sFilePath).FileVersion
                         End If
                         If (Len(Trim(svers_required)) > 0) And (Len(Trim(sfileVers)) <= 0 Or IsOlderVersion(sfileVers, svers_required)) Then
                             sErrMessage = ""
